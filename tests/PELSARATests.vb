@@ -69,7 +69,7 @@ Public Class PELSARATests
                           "Provider=SQLOLEDB.1;Initial Catalog=" & catalog & ";Data Source=SRV01" & vbCrLf, Text.Encoding.Unicode)
     End Sub
 
-    ' Mono's Windows Forms posts every form's completion to the thread of the first, so all run on one STA thread.
+    ' Under Mono a form run on a second UI thread never closes (seen here), so all run on one STA thread.
     Private Shared ReadOnly Jobs As New Concurrent.BlockingCollection(Of Action)
 
     Shared Sub New()
