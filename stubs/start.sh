@@ -16,5 +16,5 @@ install -m 755 "$repo/stubs/AssistenzaPELSARA.bat" "$script"
 mkdir -p /pelsara/HelpDesk
 ln -sf "$work/$script" /pelsara/HelpDesk/AssistenzaPELSARA.bat
 exe="$repo/src/bin/Debug/net48/InstallaHelpDesk.exe"
-if [ -n "${DISPLAY:-}" ]; then mono "$exe"; else xvfb-run -a mono "$exe"; fi
+if [ -n "${DISPLAY:-}" ]; then mono "$exe"; else xvfb-run -a -s "-screen 0 1280x1024x24 -noreset" mono "$exe"; fi
 echo "The help desk script recorded: $(cat AssistenzaPELSARA.log)"

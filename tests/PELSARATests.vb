@@ -6,7 +6,7 @@ Public Class PELSARATests
     Public Sub NamesThePCAfterTheMachineAndRunsTheScriptWithIt()
         Dim script = NewSite()
         Dim result = Run(script)
-        Assert.True(result.Form._success)
+        Assert.True(result.Success)
         Assert.Equal("Nome Computer: " & Environment.MachineName, result.Shown)
         Assert.Contains("echo """ & Environment.MachineName & """", File.ReadAllLines(script)(1))
         ' The script writes its record after a second, so the record is there only if the program waited for it.
@@ -16,7 +16,7 @@ Public Class PELSARATests
     <Fact>
     Public Sub AMissingScriptShowsItsErrorAndCloses()
         NewSite()
-        Assert.False(Run("missing.bat", AddressOf CloseMessageBox).Form._success)
+        Assert.False(Run("missing.bat", expectMessageBox:=True).Success)
     End Sub
 
     <Fact>
@@ -35,17 +35,17 @@ Public Class PELSARATests
         AddDataLink("Server", "Server")
         AddDataLink("DataLinkSpiagge", "Spiagge")
         AddDataLink("ServerCamping", "Camping")
-        Assert.Equal("Camping_" & Environment.MachineName, Run(script).Form.NomeComputer)
+        Assert.Equal("Camping_" & Environment.MachineName, Run(script).Name)
 
         ' A folder without AziendaDefault.Txt is passed over for the next.
         script = NewSite()
         Directory.CreateDirectory("C:\PELSARA\InfoSql\ServerCamping\")
         AddDataLink("DataLinkSpiagge", "Spiagge")
-        Assert.Equal("Spiagge_" & Environment.MachineName, Run(script).Form.NomeComputer)
+        Assert.Equal("Spiagge_" & Environment.MachineName, Run(script).Name)
 
         script = NewSite()
         AddDataLink("Server", New String("S"c, 70))
-        Assert.Equal(New String("S"c, 64), Run(script).Form.NomeComputer)
+        Assert.Equal(New String("S"c, 64), Run(script).Name)
     End Sub
 
     ' Makes a fresh temp folder the current directory and writes there an executable script whose second line,
@@ -69,37 +69,37 @@ Public Class PELSARATests
                           "Provider=SQLOLEDB.1;Initial Catalog=" & catalog & ";Data Source=SRV01" & vbCrLf, Text.Encoding.Unicode)
     End Sub
 
-    ' Under Mono a form run on a second UI thread never closes (seen here), so all run on one STA thread.
-    Private Shared ReadOnly Jobs As New Concurrent.BlockingCollection(Of Action)
+    ' Runs PELSARA as the program does, in an AppDomain of its own: under Mono a form ended by Application.Exit from its
+    ' worker leaves Windows Forms unfit for the next one in the same domain.
+    Private Shared Function Run(script As String, Optional expectMessageBox As Boolean = False) As (Success As Boolean, Shown As String, Name As String)
+        Dim domain = AppDomain.CreateDomain("PELSARA", Nothing, AppDomain.CurrentDomain.SetupInformation)
+        Dim result = CType(domain.CreateInstanceAndUnwrap(GetType(Runner).Assembly.FullName, GetType(Runner).FullName), Runner).Run(script, expectMessageBox)
+        AppDomain.Unload(domain)
+        Return result
+    End Function
+End Class
 
-    Shared Sub New()
+Public Class Runner
+    Inherits MarshalByRefObject
+
+    ' New PELSARA in Application.Run on an STA thread; returns _success, the text of Label2 and the name once it has
+    ' closed.
+    Public Function Run(script As String, expectMessageBox As Boolean) As (Success As Boolean, Shown As String, Name As String)
+        Dim form As PELSARA = Nothing
+        Dim label As Control = Nothing
         Dim ui As New Thread(Sub()
-                                 For Each job In Jobs.GetConsumingEnumerable()
-                                     job()
-                                 Next
+                                 form = New PELSARA With {.FileAssistenza = script}
+                                 label = form.Controls("Label2")
+                                 Application.Run(form)
                              End Sub) With {.IsBackground = True}
         ui.SetApartmentState(ApartmentState.STA)
         ui.Start()
-    End Sub
-
-    ' Runs PELSARA with the script given, as the program does, and returns it with the text of its Label2 once it
-    ' has closed.
-    Private Shared Function Run(script As String, Optional whileRunning As Action = Nothing) As (Form As PELSARA, Shown As String)
-        Dim form As PELSARA = Nothing
-        Dim label As Control = Nothing
-        Dim closed As New ManualResetEventSlim()
-        Jobs.Add(Sub()
-                     form = New PELSARA With {.FileAssistenza = script}
-                     label = form.Controls("Label2")
-                     Application.Run(form)
-                     closed.Set()
-                 End Sub)
-        whileRunning?.Invoke()
-        Assert.True(closed.Wait(TimeSpan.FromSeconds(60)), "PELSARA did not close")
-        Return (form, label.Text)
+        If expectMessageBox Then CloseMessageBox()
+        Assert.True(ui.Join(TimeSpan.FromSeconds(60)), "PELSARA did not close")
+        Return (form._success, label.Text, form.NomeComputer)
     End Function
 
-    Private Shared Sub CloseMessageBox()
+    Private Sub CloseMessageBox()
         For i = 1 To 300
             Dim box = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.GetType().Name = "MessageBoxForm")
             If box IsNot Nothing Then
