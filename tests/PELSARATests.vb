@@ -43,6 +43,7 @@ Public Class PELSARATests
         AddDataLink("DataLinkSpiagge", "Spiagge")
         Assert.Equal("Spiagge_" & Environment.MachineName, Run(script).Name)
 
+        ' A name over 64 characters is cut to its first 64.
         script = NewSite()
         AddDataLink("Server", New String("S"c, 70))
         Assert.Equal(New String("S"c, 64), Run(script).Name)
