@@ -34,6 +34,7 @@ Public Class PELSARA
             myProcess.Start()
             ' Blocks the worker thread, keeping the progress window up until the script exits.
             myProcess.WaitForExit()
+            myProcess.Close()
             _success = True
         Catch ex As Exception
             MessageBox.Show(ex.Message.ToString)
@@ -111,7 +112,7 @@ Tronca:
             sr.Close()
         Catch ex As Exception
             MessageBox.Show(ex.Message.ToString)
-            Application.Exit()
+            End
         End Try
         Return NomeDatabase
     End Function
@@ -125,7 +126,7 @@ Tronca:
             _return = connection.Database
         Catch ex As Exception
             MessageBox.Show(ex.Message.ToString)
-            Application.Exit()
+            End
         End Try
         Return _return
     End Function
