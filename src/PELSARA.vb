@@ -105,16 +105,16 @@ Tronca:
     End Sub
 
     Private Function LeggiAzienda(ByRef File As String) As String
-        Dim NomeDatabase As String = ""
+        Dim Azienda As String = ""
         Try
             Dim sr As StreamReader = New StreamReader(File)
-            NomeDatabase = sr.ReadToEnd()
+            Azienda = sr.ReadToEnd()
             sr.Close()
         Catch ex As Exception
             MessageBox.Show(ex.Message.ToString)
             End
         End Try
-        Return NomeDatabase
+        Return Azienda
     End Function
 
     Private Function NomeDatabase(ByRef File As String) As String
