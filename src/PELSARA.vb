@@ -37,7 +37,7 @@ Public Class PELSARA
             myProcess.Close()
             _success = True
         Catch ex As Exception
-            MessageBox.Show(ex.Message.ToString)
+            MessageBox.Show(ex.Message)
             _success = False
             Application.Exit()
         End Try
@@ -67,7 +67,7 @@ Public Class PELSARA
                 End If
             End If
         Catch ex As Exception
-            MessageBox.Show(ex.Message.ToString)
+            MessageBox.Show(ex.Message)
         End Try
 
         Try
@@ -81,7 +81,7 @@ Public Class PELSARA
                 End If
             End If
         Catch ex As Exception
-            MessageBox.Show(ex.Message.ToString)
+            MessageBox.Show(ex.Message)
         End Try
 
         Try
@@ -95,7 +95,7 @@ Public Class PELSARA
                 End If
             End If
         Catch ex As Exception
-            MessageBox.Show(ex.Message.ToString)
+            MessageBox.Show(ex.Message)
         End Try
 
 Tronca:
@@ -111,7 +111,7 @@ Tronca:
             Azienda = sr.ReadToEnd()
             sr.Close()
         Catch ex As Exception
-            MessageBox.Show(ex.Message.ToString)
+            MessageBox.Show(ex.Message)
             End
         End Try
         Return Azienda
@@ -125,7 +125,7 @@ Tronca:
             ' The connection is never opened; Database comes from the connection settings.
             _return = connection.Database
         Catch ex As Exception
-            MessageBox.Show(ex.Message.ToString)
+            MessageBox.Show(ex.Message)
             End
         End Try
         Return _return
