@@ -19,16 +19,15 @@ Public Class PELSARA
 
     Private Sub BackgroundWorker1_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker1.DoWork
         Try
-            Dim Path = FileAssistenza
-            Dim FileRead() As String = IO.File.ReadAllLines(Path)
+            Dim FileRead() As String = IO.File.ReadAllLines(FileAssistenza)
             ' Only the second line of the script is searched for "{1}", and the file is rewritten
             ' in place, so later runs find no placeholder there. A script with fewer than two
             ' lines throws and ends in the Catch.
             FileRead(1) = Replace(FileRead(1), "{1}", NomeComputer)
-            IO.File.WriteAllLines(Path, FileRead)
+            IO.File.WriteAllLines(FileAssistenza, FileRead)
             Dim myProcess As Process = New Process()
             Dim myProcessStartInfo As New ProcessStartInfo
-            myProcessStartInfo.FileName = Path
+            myProcessStartInfo.FileName = FileAssistenza
             myProcessStartInfo.WindowStyle = ProcessWindowStyle.Hidden
             myProcess.StartInfo = myProcessStartInfo
             myProcess.Start()
